@@ -110,8 +110,7 @@ Module Subs
         On Error Resume Next
         d = FreeFile()
         FileOpen(d, file_Lng, OpenMode.Input)
-        ' Error 53 (file not found) does not trigger the message and is handled by Resume Next.
-        If Err.Number <> 0 And Err.Number <> 53 Then
+        If Err.Number <> 0 Then
             Fehler = Err.Description & ". Please check language file name: " & file_Lng
             MsgBox(Fehler, MsgBoxStyle.OkOnly)
             FileClose()
