@@ -20,10 +20,12 @@ Public Class DLclass
             strTexT1 = ""
             ' Throws for non-HTTP addresses, and the Catch logs that like any other failure.
             DirectCast(tmpWebReq, HttpWebRequest).UserAgent = "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.1; SV1; .NET CLR 1.1.4322; .NET CLR 2.0.50727)"
-            Dim tmpWebRes = tmpWebReq.GetResponse
-            Dim tmpReader = New System.IO.StreamReader(tmpWebRes.GetResponseStream, System.Text.Encoding.ASCII)
-            ' An empty body still yields two quote characters.
-            strTexT1 = """" & tmpReader.ReadToEnd & """"
+            Using tmpWebRes = tmpWebReq.GetResponse
+                Using tmpReader = New System.IO.StreamReader(tmpWebRes.GetResponseStream, System.Text.Encoding.ASCII)
+                    ' An empty body still yields two quote characters.
+                    strTexT1 = """" & tmpReader.ReadToEnd & """"
+                End Using
+            End Using
 
             TMP1 = ""
 

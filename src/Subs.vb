@@ -92,6 +92,8 @@ Module Subs
                 wrResponse = wrRequest.GetResponse()
                 objReader = New StreamReader(wrResponse.GetResponseStream(), System.Text.Encoding.ASCII)
                 checkversion = objReader.ReadToEnd
+                objReader.Close()
+                wrResponse.Close()
 
                 My.Application.DoEvents()
                 DLversion = DateAndTime.Now()
