@@ -61,7 +61,7 @@ Module Subs
 
                 ' check version
                 checkversion = ""
-                Dim mycpuid As String = ""
+                Dim mycpuspeed As String = ""
                 Dim mycpuname As String = ""
 
                 Dim query As ManagementObject = New ManagementObject
@@ -70,7 +70,7 @@ Module Subs
                 ' the earlier values.
                 For Each query In collection.GetInstances()
                     ' Str puts a leading space before a positive number, so 3400 becomes " 3400".
-                    mycpuid = Str(Convert.ToInt32(query.GetPropertyValue("MaxClockSpeed")))
+                    mycpuspeed = Str(Convert.ToInt32(query.GetPropertyValue("MaxClockSpeed")))
                     mycpuname = Trim(query.GetPropertyValue("Name").ToString())
                 Next
 
@@ -79,7 +79,7 @@ Module Subs
                 user_agent = My.Application.Info.AssemblyName & " " & Application.ProductVersion & "-" & Status.ToolStripStatusLabel2.Text
                 user_agent = user_agent & ", " & Environment.UserName & "," & Environment.MachineName
                 user_agent = user_agent & ", " & mycpuname
-                user_agent = user_agent & ", " & mycpuid
+                user_agent = user_agent & ", " & mycpuspeed
                 ' Bytes are converted to whole MiB, so 8589934592 becomes 8192.
                 user_agent = user_agent & ", " & Int(My.Computer.Info.TotalPhysicalMemory / 1024 / 1024).ToString
                 user_agent = user_agent & ", " & My.Computer.Screen.Bounds.Width.ToString & "x" & My.Computer.Screen.Bounds.Height.ToString
