@@ -64,7 +64,7 @@ Module Subs
                 Dim mycpuspeed As String = ""
                 Dim mycpuname As String = ""
 
-                Dim query As ManagementObject = New ManagementObject
+                Dim query As ManagementObject
                 Dim collection As ManagementClass = New ManagementClass("Win32_Processor")
                 ' On machines with several processor instances, the last one returned overwrites
                 ' the earlier values.
