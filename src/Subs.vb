@@ -221,7 +221,7 @@ Module Subs
             Call Set_Language()
             Call Log(q(260))
         Else
-            Dim filenumber As String
+            Dim filenumber As Integer
             filenumber = FreeFile()
             FileOpen(filenumber, file_Ini, OpenMode.Input)
             Dim line = ""
@@ -313,7 +313,7 @@ Module Subs
     End Sub
 
     Sub save_Configfile()
-        Dim filenumber As String
+        Dim filenumber As Integer
         filenumber = FreeFile()
         ' Output mode truncates the existing file. Booleans are written as True/False and times as
         ' HH:mm:ss, and the loader converts these back.
